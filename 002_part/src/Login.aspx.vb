@@ -1,0 +1,84 @@
+Imports System.Web
+Imports System.Web.HttpApplication
+Imports System.Web.HttpContext
+
+Imports System.Web.HttpServerUtility
+Imports System.Web.UI
+
+Imports System.Web.UI.Page
+Imports System.Web.UI.WebControls
+
+
+Partial Class Login
+    Inherits System.Web.UI.Page
+
+    '用户登录
+    Protected Sub BtnOk_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles BtnOk.Click
+        If TxtName.Text = "" Or Txtpassword.Text = "" Then
+            Lblts.Visible = True
+            Lblts.Text = "会员名或密码不能为空！"
+            Exit Sub
+        End If
+
+        Dim stuName As String = TxtName.Text.Replace("'", "")
+        Dim pwd As String = Txtpassword.Text.Replace("'", "")
+
+        Dim stu As UserInfo = New UserInfo()
+
+
+        '检查密码有效性
+        If stu.login(stuName, pwd) = 1 Then
+
+            '用户名加入cookie
+            Dim cookieNname As HttpCookie = New HttpCookie("name")
+            cookieNname.HttpOnly = True
+            cookieNname.Value = stuName
+            Response.Cookies.Add(cookieNname)
+            '密码加入cookie
+            Dim cookiePwd As HttpCookie = New HttpCookie("pwd")
+            cookiePwd.HttpOnly = True
+            cookiePwd.Value = pwd
+            Response.Cookies.Add(cookiePwd)
+
+            stu.getUser(stuName)
+
+            '专业加入cookie
+            Dim cookiespecial As HttpCookie = New HttpCookie("special")
+            cookiespecial.HttpOnly = True
+            cookiespecial.Value = stu.specialid
+            Response.Cookies.Add(cookiespecial)
+            '专业名称加入cookie
+            Dim cookiespecialname As HttpCookie = New HttpCookie("specialname")
+            cookiespecialname.HttpOnly = True
+            cookiespecialname.Value = Server.UrlEncode(stu.specialty)
+            Response.Cookies.Add(cookiespecialname)
+            '年级加入cookie
+            Dim cookiegrade As HttpCookie = New HttpCookie("grade")
+            cookiegrade.HttpOnly = True
+            cookiegrade.Value = stu.gradeid
+            Response.Cookies.Add(cookiegrade)
+            '年级加入cookie
+            Dim cookiegradename As HttpCookie = New HttpCookie("gradename")
+            cookiegradename.HttpOnly = True
+            cookiegradename.Value = Server.UrlEncode(stu.gradename)
+            Response.Cookies.Add(cookiegradename)
+            '班级加入cookie
+            Dim cookieclass As HttpCookie = New HttpCookie("class")
+            cookieclass.HttpOnly = True
+            cookieclass.Value = stu.classid
+            Response.Cookies.Add(cookieclass)
+            '班级加入cookie
+            Dim cookieclassname As HttpCookie = New HttpCookie("classname")
+            cookieclassname.HttpOnly = True
+            cookieclassname.Value = Server.UrlEncode(stu.classname)
+            Response.Cookies.Add(cookieclassname)
+
+
+            '跳转网页
+            Response.Redirect("index.aspx")
+        Else
+            Lblts.Text = "用户名或密码错误！"
+        End If
+
+    End Sub
+End Class

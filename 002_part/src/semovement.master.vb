@@ -1,0 +1,29 @@
+Imports System.Web
+
+Public Class MasterPage
+    Inherits System.Web.UI.MasterPage
+
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If Not IsPostBack Then
+            Dim szUserName As HttpCookie = Request.Cookies("name")
+            If szUserName Is Nothing Then
+                Response.Redirect("login.aspx")
+            End If
+            lblschool.Text = ClsPublic.getSchool()
+
+            ''检查权限，并设置管理菜单可见性
+            If ClsPublic.getAuthor(szUserName.Value.Trim()) = "是" Then
+                manager.Visible = True
+                infoManager.Visible = False
+                paraDefine.Visible = True
+            Else
+                manager.Visible = False
+                infoManager.Visible = True
+                paraDefine.Visible = False
+            End If
+        End If
+
+    End Sub
+
+End Class
