@@ -14,7 +14,7 @@ Partial Public Class SpecialManager
             If Request("action") = "edit" AndAlso (Not Request("id") Is Nothing) Then
                 cls = New specialty(CInt(Request("id")))
                 If cls IsNot Nothing Then
-                    txtSpecial.Text = cls.specialty.Trim
+                    txtSpecial.Text = cls.specialtyname.Trim
                 End If
             End If
         End If
@@ -22,7 +22,7 @@ Partial Public Class SpecialManager
 
     Protected Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         cls = New specialty
-        cls.specialty = txtSpecial.Text.Trim
+        cls.specialtyname = txtSpecial.Text.Trim
         ' Edit mode takes the id from the query string and skips the duplicate-name check.
         If Request("action") = "edit" Then
             Try
