@@ -69,13 +69,18 @@ Public Class ClsPublic
     End Function
     Protected Sub Alert(ByVal msg As String)
         Dim up As New UpdatePanel
-        ScriptManager.RegisterStartupScript(Me, up.GetType, "AlertMessage", String.Format("javascript:alert('{0}');{1}", msg, vbCrLf), True)
+        Dim script As String = String.Format("javascript:alert('{0}');{1}", msg, vbCrLf)
+        ' Mono's ScriptManager.RegisterStartupScript drops the script on a page without a ScriptManager.
+        If ScriptManager.GetCurrent(Me) Is Nothing Then ClientScript.RegisterStartupScript(up.GetType, "AlertMessage", script, True)
+        ScriptManager.RegisterStartupScript(Me, up.GetType, "AlertMessage", script, True)
     End Sub
 
 
     Protected Sub OpenNewWindow(ByVal windowName As String)
         Dim up As New UpdatePanel
-        ScriptManager.RegisterStartupScript(Me, up.GetType, "OpenNewWindow", String.Format("javascript:window.open('{0}','_blank');{1}", windowName, vbCrLf), True)
+        Dim script As String = String.Format("javascript:window.open('{0}','_blank');{1}", windowName, vbCrLf)
+        If ScriptManager.GetCurrent(Me) Is Nothing Then ClientScript.RegisterStartupScript(up.GetType, "OpenNewWindow", script, True)
+        ScriptManager.RegisterStartupScript(Me, up.GetType, "OpenNewWindow", script, True)
     End Sub
 
     Public Shared Function getStatistics(ByVal strStart As String, ByVal strTerm As String, ByVal strClassid As String) As DataSet

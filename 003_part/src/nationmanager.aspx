@@ -1,0 +1,16 @@
+<%@ Page Language="C#" MasterPageFile="~/semovement.master" AutoEventWireup="false" Inherits="nationManager" %>
+<asp:Content ID="Content1" ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
+    <h3>民族管理</h3>
+    民族：<asp:TextBox ID="txtNation" runat="server"></asp:TextBox>
+    <asp:Button ID="btnSave" runat="server" Text="保存" />
+    <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" ControlToValidate="txtNation" ErrorMessage="*"></asp:RequiredFieldValidator>
+    <asp:Label ID="Lblts" runat="server" ForeColor="Red"></asp:Label>
+    <asp:GridView ID="GridViewNations" runat="server" AutoGenerateColumns="false" DataKeyNames="id" CellPadding="4">
+        <Columns>
+            <asp:BoundField DataField="id" HeaderText="编号" />
+            <asp:BoundField DataField="nation" HeaderText="民族" />
+            <asp:HyperLinkField HeaderText="编辑" Text="编辑" DataNavigateUrlFields="id" DataNavigateUrlFormatString="nationmanager.aspx?action=edit&amp;id={0}" />
+            <asp:TemplateField HeaderText="删除"><ItemTemplate><asp:LinkButton ID="btnDelete" runat="server" CommandName="del" CausesValidation="false" Text="删除"></asp:LinkButton></ItemTemplate></asp:TemplateField>
+        </Columns>
+    </asp:GridView>
+</asp:Content>
