@@ -127,16 +127,16 @@ Public Class AdminPagesTests
         Dim special As String = Regex.Match(b.Html, "value=""(\d+)"">年级专业<").Groups(1).Value
         b.Post(Browser.Form(P & "ddlspecial", special, P & "txtgrade", "2024"), P & "btnSave")
         Assert.Equal("年级为两位年", b.TextOf("ctl00_ContentPlaceHolder1_Lblts"))
-        b.Post(Browser.Form(P & "ddlspecial", special, P & "txtgrade", "24"), P & "btnSave")
-        Assert.Contains(">24<", b.Html)
-        b.Post(Browser.Form(P & "ddlspecial", special, P & "txtgrade", "24"), P & "btnSave")
+        b.Post(Browser.Form(P & "ddlspecial", special, P & "txtgrade", "41"), P & "btnSave")
+        Assert.Contains(">41<", b.Html)
+        b.Post(Browser.Form(P & "ddlspecial", special, P & "txtgrade", "41"), P & "btnSave")
         Assert.Equal("该年级已经存在", b.TextOf("ctl00_ContentPlaceHolder1_Lblts"))
-        b.Get("grademanager.aspx?action=edit&id=" & b.IdInRow(">24<"))
-        b.Post(Browser.Form(P & "txtgrade", "25"), P & "btnSave")
-        Assert.Contains(">25<", b.Html)
-        Assert.DoesNotContain(">24<", b.Html)
-        b.ClickInRow(">25<", "删除")
-        Assert.DoesNotContain(">25<", b.Html)
+        b.Get("grademanager.aspx?action=edit&id=" & b.IdInRow(">41<"))
+        b.Post(Browser.Form(P & "txtgrade", "42"), P & "btnSave")
+        Assert.Contains(">42<", b.Html)
+        Assert.DoesNotContain(">41<", b.Html)
+        b.ClickInRow(">42<", "删除")
+        Assert.DoesNotContain(">42<", b.Html)
     End Sub
 
     <Fact>
