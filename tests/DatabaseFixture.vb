@@ -3,6 +3,9 @@ Imports System.Diagnostics
 Imports System.IO
 Imports System.Net.Sockets
 
+' The site tests write evaluation records through ClsPublic.StrConn, which the data tests read too.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Starts the SQL Server stand-in on a fresh database file at the address and port of strconn.</summary>
 Public Class DatabaseFixture
     Implements IDisposable
@@ -50,3 +53,4 @@ End Class
 Public Class DatabaseCollection
     Implements ICollectionFixture(Of DatabaseFixture)
 End Class
+

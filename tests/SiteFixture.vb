@@ -6,6 +6,7 @@ Public Class SiteFixture
     Implements IDisposable
 
     Public Shared ReadOnly Root As New Uri("http://127.0.0.1:18080/")
+    Public Const ConnectionString As String = "Data Source=127.0.0.1,14332;Initial Catalog=school;User ID=sa;Password=sa"
     Private ReadOnly outDir As String = Path.Combine(Path.GetTempPath(), "school-site-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
@@ -20,7 +21,7 @@ Public Class SiteFixture
         info.EnvironmentVariables("OUT") = outDir
         info.EnvironmentVariables("SITE_PORT") = CStr(Root.Port)
         info.EnvironmentVariables("FCGI_PORT") = "19000"
-        info.EnvironmentVariables("SQL_PORT") = "14332"
+        info.EnvironmentVariables("SQL_PORT") = New SqlClient.SqlConnectionStringBuilder(ConnectionString).DataSource.Split(","c)(1)
         Using p As Process = Process.Start(info)
             Dim text As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()

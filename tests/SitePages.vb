@@ -77,4 +77,25 @@ Public Module SitePages
         Next
         teacher.Post(form, P & "btnsave")
     End Sub
+
+    ''' <summary>
+    ''' Saves an evaluation record through CommonInfo, as no page writes them, into the database of the
+    ''' site that the tests started (school year 2025, 第一学期).
+    ''' </summary>
+    Public Sub AddRecord(ByVal num As String, ByVal stype As Integer, ByVal mark As Integer)
+        Dim saved As String = ClsPublic.StrConn
+        ClsPublic.StrConn = SiteFixture.ConnectionString
+        Try
+            Dim info As New CommonInfo()
+            info.studynum = num
+            info.stype = stype
+            info.summark = mark
+            info.content = "记录" & stype
+            info.termdate = "2025"
+            info.term = "第一学期"
+            info.saveCommonInfo()
+        Finally
+            ClsPublic.StrConn = saved
+        End Try
+    End Sub
 End Module

@@ -327,7 +327,7 @@ Public Class CommonInfo
     ''' <returns></returns>
     ''' <param name="strType">信息类型</param>
     ''' <remarks></remarks>
-    Public Shared Function getCommonInfos(ByVal strNum As String, ByVal strType As String, ByVal strTermDate As String, ByVal strTerm As String) As DataSet
+    Public Shared Function getCommonInfos(ByVal strNum As String, ByVal strTermDate As String, ByVal strTerm As String, ByVal strType As String) As DataSet
         Dim ds As DataSet = Nothing
         Dim strsql As String = ""
         strsql = " select b.id,a.name,a.studynum,isnull(b.datedo,'') as datedo,isnull(b.level,'') as level,isnull(b.content,'') as content," & vbCrLf

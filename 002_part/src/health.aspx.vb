@@ -43,7 +43,7 @@ Partial Public Class health
 
     Private Sub getHealthInfo()
         ' Only the first returned row is shown; any further rows are ignored.
-        Dim datas As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 17)
+        Dim datas As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 19)
         If (datas.Tables(0).Rows.Count > 0) Then
             Label1.Text = datas.Tables(0).Rows(0)("content").ToString.Trim
             Label2.Text = datas.Tables(0).Rows(0)("prover").ToString.Trim
