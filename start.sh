@@ -23,7 +23,7 @@ for proj in 002_part/src/App.vbproj 003_part/src/App.vbproj stubs/SqlServer/SqlS
 done
 
 mkdir -p "$run" "$site/bin" "$site/images"
-cp "$root"/002_part/src/*.aspx "$root"/002_part/src/*.master "$root"/003_part/src/*.aspx "$site/" 2>/dev/null || true
+cp "$root"/002_part/src/*.aspx "$root"/002_part/src/*.master "$root"/003_part/src/*.aspx "$site/"
 cp "$root"/site/images/* "$site/images/"
 cp "$root"/002_part/src/bin/Debug/net48/*.dll "$site/bin/"
 cp "$root"/003_part/src/bin/Debug/net48/*.dll "$site/bin/"
