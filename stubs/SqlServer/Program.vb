@@ -387,26 +387,21 @@ Public Class TdsReader
         Return Encoding.Unicode.GetString(data, pos - byteCount, byteCount)
     End Function
 
-    ''' <summary>TYPE_INFO and value of one parameter: int, float, bit and the string types.</summary>
+    ''' <summary>TYPE_INFO and value of one parameter of the types the code sends: int, nvarchar and ntext.</summary>
     Public Function Value() As Object
         Dim type As Integer = Byte1()
         Select Case type
-            Case &H26, &H68, &H6D
+            Case &H26
                 Byte1()
                 Dim length As Integer = Byte1()
                 pos += length
-                Select Case length
-                    Case 0 : Return DBNull.Value
-                    Case 1 : Return CLng(data(pos - 1))
-                    Case 2 : Return CLng(BitConverter.ToInt16(data, pos - 2))
-                    Case 4 : Return If(type = &H6D, CObj(CDbl(BitConverter.ToSingle(data, pos - 4))), CObj(CLng(BitConverter.ToInt32(data, pos - 4))))
-                    Case Else : Return If(type = &H6D, CObj(BitConverter.ToDouble(data, pos - 8)), CObj(BitConverter.ToInt64(data, pos - 8)))
-                End Select
-            Case &HE7, &HEF, &HA7, &HAF
+                If length = 0 Then Return DBNull.Value
+                Return If(length = 8, BitConverter.ToInt64(data, pos - 8), CLng(BitConverter.ToInt32(data, pos - 4)))
+            Case &HE7
                 Dim maxLength As Integer = UInt2()
                 pos += 5
-                Dim enc As Encoding = If(type = &HE7 OrElse type = &HEF, Encoding.Unicode, Encoding.UTF8)
                 If maxLength = &HFFFF Then
+                    ' nvarchar(max), sent in chunks
                     Dim total As Long = BitConverter.ToInt64(data, pos)
                     pos += 8
                     If total = -1 Then Return DBNull.Value
@@ -417,19 +412,19 @@ Public Class TdsReader
                         parts.Write(data, pos, chunk)
                         pos += chunk
                     Loop
-                    Return enc.GetString(parts.ToArray())
+                    Return Encoding.Unicode.GetString(parts.ToArray())
                 End If
                 Dim length As Integer = UInt2()
                 If length = &HFFFF Then Return DBNull.Value
                 pos += length
-                Return enc.GetString(data, pos - length, length)
-            Case &H63, &H23
+                Return Encoding.Unicode.GetString(data, pos - length, length)
+            Case &H63
                 Int4()
                 pos += 5
                 Dim length As Integer = Int4()
                 If length < 0 Then Return DBNull.Value
                 pos += length
-                Return If(type = &H63, Encoding.Unicode, Encoding.UTF8).GetString(data, pos - length, length)
+                Return Encoding.Unicode.GetString(data, pos - length, length)
             Case Else
                 Throw New NotSupportedException("parameter type " & type)
         End Select
