@@ -59,6 +59,8 @@ Public Class DataTests
         Assert.NotEqual(0, saved.id)
         Assert.Equal("记录", saved.content)
         Assert.Equal("4", CommonInfo.getCommonInfosSum("3201", Year, Term, "3"))
+        Assert.Single(CommonInfo.getCommonInfos("3201", Year, Term, "3").Tables(0).Rows)
+        Assert.Empty(CommonInfo.getCommonInfos("3201", "2024-2025", Term, "3").Tables(0).Rows)
 
         saved.summark = 6
         saved.content = "改过"
@@ -97,6 +99,7 @@ Public Class DataTests
         ' 59 and the ungraded course fail; 60 passes.
         Assert.Equal("2", StudentGrades.getNoPassNum("3203", Term, Year))
         Assert.Equal("0", StudentGrades.getAvgGrade("3203", "下学期", Year))
+        Assert.Equal("0", StudentGrades.getNoPassNum("3203", "下学期", Year))
     End Sub
 
     <Fact>
@@ -128,13 +131,43 @@ Public Class DataTests
         leave.starttime = New Date(2026, 3, 1)
         leave.endtime = New Date(2026, 3, 3)
         leave.reason = "病假"
-        leave.saveLeave()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            leave.saveLeave()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Dim rows As DataTable = LeavesSchoolInfo.getLeaves("3205").Tables(0)
         Assert.Equal(1, rows.Rows.Count)
+        Assert.Equal("2026-03-01", rows.Rows(0)("starttime").ToString())
         Assert.Equal("病假", rows.Rows(0)("reason").ToString())
         Assert.Equal("学生3205", rows.Rows(0)("name").ToString())
         LeavesSchoolInfo.DeleteLeave(rows.Rows(0)("id").ToString())
         Assert.Equal(0, LeavesSchoolInfo.getLeaves("3205").Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ScholarshipAndNoScholarshipListsShareTheClass()
+        For Each num As String In {"3271", "3272", "3273", "3274", "3275"}
+            AddStudent(num, 327)
+        Next
+        ' 70% of 5 rounds to 4, and the one other student goes without.
+        Assert.Equal(4, ClsPublic.getBurses(Year, Term, "327").Tables(0).Rows.Count)
+        Assert.Equal(1, ClsPublic.getNoBurses(Year, Term, "327").Tables(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub LoginGivesItsConnectionBack()
+        Dim saved As String = ClsPublic.StrConn
+        ClsPublic.StrConn = saved & ";Max Pool Size=1;Connect Timeout=3"
+        Try
+            Dim user As New UserInfo()
+            Assert.Equal(1, user.login("admin", "123456"))
+            Assert.Equal(4, user.login("admin", "wrong"))
+        Finally
+            ClsPublic.StrConn = saved
+        End Try
     End Sub
 
     <Fact>

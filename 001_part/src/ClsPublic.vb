@@ -28,6 +28,7 @@ Public Class ClsPublic
             strSql = " insert into  tb_paras(content,type)"
             strSql = strSql & "values('" + Replace(schoolname, "'", "''") + "','学院名称') "
         End If
+        dr.Close()
         SqlHelper.ExecuteNonQuery(ClsPublic.StrConn, CommandType.Text, strSql)
 
     End Sub
@@ -172,7 +173,7 @@ Public Class ClsPublic
         If dss.Tables(0).Rows.Count > 0 Then
             num = dss.Tables(0).Rows(0)("studentnum").ToString.Trim
         End If
-        num = CType(num * 0.3, Integer)
+        num = num - CType(num * 0.7, Integer)
         strStart = Replace(strStart, "'", "''")
         strTerm = Replace(strTerm, "'", "''")
         strClassid = Replace(strClassid, "'", "''")

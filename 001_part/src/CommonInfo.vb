@@ -337,7 +337,7 @@ Public Class CommonInfo
         strsql += " from tb_student a " & vbCrLf
         strsql += " left join tb_politics b on a.studynum=b.studynum " & vbCrLf
         strsql += " where 1=1 " & vbCrLf
-        strsql += " and b.term=@strTerm  and b.stype=@strType" & vbCrLf
+        strsql += " and b.termdate=@strTermDate and b.term=@strTerm  and b.stype=@strType" & vbCrLf
         strsql += " and a.studynum=@strNum "
 
         ' Type 5 is listed in entry order. Other types are listed newest first by datedo, which
@@ -349,6 +349,7 @@ Public Class CommonInfo
         End If
 
         ds = SqlHelper.ExecuteDataset(ClsPublic.StrConn, CommandType.Text, strsql,
+            New SqlParameter("@strTermDate", If(strTermDate, "")),
             New SqlParameter("@strTerm", If(strTerm, "")),
             New SqlParameter("@strType", If(strType, "")),
             New SqlParameter("@strNum", If(strNum, "")))

@@ -243,9 +243,10 @@ Public Class StudentGrades
         strsql += " left join tb_classandcourseandterm b on a.classid=b.classid and b.termyear=@termyear and b.termdate=@termdate" & vbCrLf
         strsql += " left join tb_course c on b.courseid=c.id " & vbCrLf
         strsql += " left join tb_studygrade d on d.classcourseid=b.id and a.studynum=d.studynum " & vbCrLf
-        ' A class course with no grade record counts as failed, because its grade is taken as 0.
+        ' A class course with no grade record counts as failed, because its grade is taken as 0;
+        ' the empty row of a term with no class course counts for nothing.
         ' The pass mark is 60, so 59 fails and 60 passes.
-        strsql += " where a.studynum=@studynum and isnull(d.grade,0)<60) as m" & vbCrLf
+        strsql += " where a.studynum=@studynum and b.id is not null and isnull(d.grade,0)<60) as m" & vbCrLf
         dst = SqlHelper.ExecuteDataset(ClsPublic.StrConn, CommandType.Text, strsql, _
             New SqlClient.SqlParameter("@termyear", If(strTermyear, "")), _
             New SqlClient.SqlParameter("@termdate", If(strterm, "")), _

@@ -210,7 +210,7 @@ Public Class StudentInfo
             New SqlClient.SqlParameter("@name", If(Me._name, "")), _
             New SqlClient.SqlParameter("@nationid", Me._nationid), _
             New SqlClient.SqlParameter("@sex", Me._sex), _
-            New SqlClient.SqlParameter("@birthday", CStr(Me._birthday)), _
+            New SqlClient.SqlParameter("@birthday", Me._birthday.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)), _
             New SqlClient.SqlParameter("@address", If(Me._address, "")), _
             New SqlClient.SqlParameter("@classid", Me._classid), _
             New SqlClient.SqlParameter("@dorm", If(Me._dorm, "")), _
@@ -234,7 +234,7 @@ Public Class StudentInfo
             New SqlClient.SqlParameter("@name", If(Me._name, "")), _
             New SqlClient.SqlParameter("@nationid", Me._nationid), _
             New SqlClient.SqlParameter("@sex", Me._sex), _
-            New SqlClient.SqlParameter("@birthday", CStr(Me._birthday)), _
+            New SqlClient.SqlParameter("@birthday", Me._birthday.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)), _
             New SqlClient.SqlParameter("@address", If(Me._address, "")), _
             New SqlClient.SqlParameter("@classid", Me._classid), _
             New SqlClient.SqlParameter("@dorm", If(Me._dorm, "")), _

@@ -65,13 +65,12 @@ Public Class LeavesSchoolInfo
         Dim strSql As String = ""
         strSql = " insert into tb_leave(studynum,starttime,endtime,reason)"
         strSql += " values(@studynum,@starttime,@endtime,@reason) "
-        ' The dates are sent as text in the current culture's format and converted by SQL Server,
-        ' so that text must be in a form the server accepts. A null studynum or reason is stored
-        ' as an empty string.
+        ' The dates are sent as yyyy-MM-dd text, whatever the current culture. A null studynum or
+        ' reason is stored as an empty string.
         SqlHelper.ExecuteNonQuery(ClsPublic.StrConn, CommandType.Text, strSql,
             New SqlParameter("@studynum", If(_studynum, "")),
-            New SqlParameter("@starttime", CStr(_starttime)),
-            New SqlParameter("@endtime", CStr(_endtime)),
+            New SqlParameter("@starttime", _starttime.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)),
+            New SqlParameter("@endtime", _endtime.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)),
             New SqlParameter("@reason", If(_reason, "")))
     End Sub
 

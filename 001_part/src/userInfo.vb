@@ -141,6 +141,7 @@ Public Class UserInfo
         Else
             retResult = 4  '-用户不存
         End If
+        dr.Close()
         Return retResult
     End Function
 
