@@ -2,12 +2,10 @@
 <Collection("site")>
 Public Class AdminPagesTests
     <Fact>
-    Public Sub LoginSetsCookiesAndOpensIndex()
+    Public Sub LoginOpensIndexAndSendsNoPasswordBack()
         Dim b As Browser = LogOn("admin", "123456")
         Assert.EndsWith("/index.aspx", b.Url.AbsolutePath)
-        Dim cookies As Net.CookieCollection = b.Cookies.GetCookies(SiteFixture.Root)
-        Assert.Equal("admin", cookies("name").Value)
-        Assert.Equal("123456", cookies("pwd").Value)
+        Assert.DoesNotContain("123456", b.Cookies.GetCookieHeader(SiteFixture.Root))
     End Sub
 
     <Fact>
@@ -27,8 +25,14 @@ Public Class AdminPagesTests
     End Sub
 
     <Fact>
-    Public Sub MenusFollowTheRoleAndNeedTheLoginCookie()
+    Public Sub MenusFollowTheRoleAndNeedALogin()
         Dim anonymous As New Browser()
+        anonymous.Get("index.aspx")
+        Assert.EndsWith("/login.aspx", anonymous.Url.AbsolutePath)
+        anonymous.Get("CommonPage.aspx")
+        Assert.EndsWith("/login.aspx", anonymous.Url.AbsolutePath)
+        ' A name cookie set by the browser itself is no login.
+        anonymous.Cookies.Add(New Net.Cookie("name", "admin", "/", SiteFixture.Root.Host))
         anonymous.Get("index.aspx")
         Assert.EndsWith("/login.aspx", anonymous.Url.AbsolutePath)
 
@@ -69,10 +73,17 @@ Public Class AdminPagesTests
         Assert.Equal("新密码不一致!", b.TextOf("ctl00_ContentPlaceHolder1_lblTs"))
         b.Post(Browser.Form(P & "TxtPwdOld", "123456", P & "TxtPwdNew1", "n1", P & "TxtPwdNew2", "n1"), P & "BtnModySec")
         Assert.Equal("修改成功！", b.TextOf("ctl00_ContentPlaceHolder1_lblTs"))
+        ' The old password is the current one, also for a second change in the same login.
+        b.Post(Browser.Form(P & "TxtPwdOld", "n1", P & "TxtPwdNew1", "n1", P & "TxtPwdNew2", "n1"), P & "BtnModySec")
+        Assert.Equal("修改成功！", b.TextOf("ctl00_ContentPlaceHolder1_lblTs"))
         Assert.EndsWith("/index.aspx", LogOn("pwduser", "n1").Url.AbsolutePath)
 
         admin.Get("usermanager.aspx")
         Dim id As String = admin.IdInRow(">pwduser<")
+        ' A reset link opened from another site resets nothing; the one in the list does.
+        admin.Url = New Uri("http://elsewhere.invalid/")
+        admin.Get(New Uri(SiteFixture.Root, "usermanager.aspx?id=" & id).ToString())
+        Assert.EndsWith("/login.aspx", LogOn("pwduser", "123456").Url.AbsolutePath)
         admin.Get("usermanager.aspx?id=" & id)
         Assert.EndsWith("/index.aspx", LogOn("pwduser", "123456").Url.AbsolutePath)
     End Sub
@@ -85,7 +96,8 @@ Public Class AdminPagesTests
         Assert.Contains("用户一班", admin.Html)
         Assert.Contains("teacher1", admin.Html)
         Dim teacher As Browser = LogOn("teacher1", "123456")
-        Assert.NotEqual("0", teacher.Cookies.GetCookies(SiteFixture.Root)("class").Value)
+        teacher.Get("studentview.aspx")
+        Assert.DoesNotContain("ddlspecial", teacher.Html)
 
         AddUser(admin, "用户专业", "teacher1", "否")
         Assert.Equal("该用户名已经存在", admin.TextOf("ctl00_ContentPlaceHolder1_lblts"))
@@ -142,6 +154,8 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub ClassesAreAddedRenamedAndDeleted()
         Dim b As Browser = LogOn("admin", "123456")
+        ' A class whose specialty is not the first in the list keeps its grade when renamed.
+        Save(b, "specialmanager.aspx", "txtSpecial", "班级前专业")
         AddClass(b, "班级专业", "26", "网络一班")
         Assert.Contains(">网络一班<", b.Html)
         Assert.Contains(">班级专业<", b.Html)

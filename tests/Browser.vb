@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Text
 Imports System.Text.RegularExpressions
 
-''' <summary>Fetches pages and posts their forms back as a browser does, keeping cookies.</summary>
+''' <summary>Fetches pages and posts their forms back as a browser does, keeping cookies and sending the current page as referrer.</summary>
 Public Class Browser
     Public ReadOnly Cookies As New CookieContainer()
     Public Html As String = ""
@@ -111,6 +111,7 @@ Public Class Browser
     Private Function Send(ByVal address As Uri, ByVal body As String) As String
         Dim request As HttpWebRequest = CType(WebRequest.Create(address), HttpWebRequest)
         request.CookieContainer = Cookies
+        If Url IsNot Nothing Then request.Referer = Url.ToString()
         request.Timeout = 120000
         If body IsNot Nothing Then
             request.Method = "POST"

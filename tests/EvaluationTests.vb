@@ -13,13 +13,14 @@ Public Class EvaluationTests
         Public Sub New()
             Teacher = NewTeacher("评测")
             Schedule(Teacher, "数学评测")
-            For Each s As String() In {New String() {"E1", "甲", "80"}, New String() {"E2", "乙", "90"}, New String() {"E3", "丙", "70"}, New String() {"E4", "丁", "60"}}
+            For Each s As String() In {New String() {"E1", "甲", "80"}, New String() {"E2", "乙", "90"}, New String() {"E3", "丙", "70"}, New String() {"E4", "丁&戊", "60"}}
                 AddStudent(Teacher, s(0), s(1))
                 EnterGrades(Teacher, s(0), s(2))
             Next
             For stype As Integer = 1 To 20
                 AddRecord("E1", stype, stype)
             Next
+            AddRecord("E2", 1, 0, "<i>好</i>")
             Teacher.Get("SignIn.aspx?snum=E1")
             Teacher.Post(Browser.Form(P & "txtStart", "2025"), P & "btnNext")
             Teacher.Post(Browser.Form(Regex.Match(Teacher.Html, "name=""([^""]*txtmark)""").Groups(1).Value, "2"), P & "btnOk")
@@ -87,6 +88,22 @@ Public Class EvaluationTests
         Assert.Contains("记录1", t.Html)
         Assert.Equal("20.6", t.TextOf("lbl7"))
         Assert.Equal("20.6", Ranking("E1", 3))
+        ' Record text shows as text.
+        Open("btnDetail", "E2")
+        t.Get("politics.aspx")
+        Assert.Contains("&lt;i&gt;好&lt;/i&gt;", t.Html)
+    End Sub
+
+    <Fact>
+    Public Sub ReportsShowOnlyTheStudentChosenInTheirOwnSession()
+        Dim other As Browser = LogOn("t评测", "123456")
+        Open("btnDetail")
+        For Each page As String In {"politics.aspx", "ability.aspx", "continuation.aspx", "education.aspx"}
+            t.Get(page)
+            other.Get(page)
+            Assert.Contains("学号 E1", t.Html)
+            Assert.DoesNotContain("学号 E1", other.Html)
+        Next
     End Sub
 
     <Fact>
@@ -151,7 +168,7 @@ Public Class EvaluationTests
 
         Open("btnNoBurse")
         t.Get("noburse.aspx")
-        Assert.Contains(">丁<", t.Html)
+        Assert.Contains(">丁&amp;戊<", t.Html)
         Assert.DoesNotContain(">甲<", t.Html)
         Assert.Equal("4", t.TextOf("lblAll"))
         Assert.Equal("1", t.TextOf("lblNo"))

@@ -82,7 +82,7 @@ Public Module SitePages
     ''' Saves an evaluation record through CommonInfo, as no page writes them, into the database of the
     ''' site that the tests started (school year 2025, 第一学期).
     ''' </summary>
-    Public Sub AddRecord(ByVal num As String, ByVal stype As Integer, ByVal mark As Integer)
+    Public Sub AddRecord(ByVal num As String, ByVal stype As Integer, ByVal mark As Integer, Optional ByVal content As String = Nothing)
         Dim saved As String = ClsPublic.StrConn
         ClsPublic.StrConn = SiteFixture.ConnectionString
         Try
@@ -90,7 +90,7 @@ Public Module SitePages
             info.studynum = num
             info.stype = stype
             info.summark = mark
-            info.content = "记录" & stype
+            info.content = If(content, "记录" & stype)
             info.termdate = "2025"
             info.term = "第一学期"
             info.saveCommonInfo()

@@ -8,6 +8,8 @@ Public Class TeacherPagesTests
         Dim t As Browser = NewTeacher("排课")
         Schedule(t, "数学排课")
         Assert.Equal("该课程安排成功", t.TextOf(Lbl))
+        ' The teacher's class list is locked in the browser too.
+        Assert.Matches("<select(?=[^>]*ddlclass"")[^>]*disabled=""disabled""", t.Html)
         Schedule(t, "数学排课")
         Assert.Equal("该课程已经安排", t.TextOf(Lbl))
 
@@ -19,7 +21,9 @@ Public Class TeacherPagesTests
 
     <Fact>
     Public Sub StudentsAreAddedViewedEditedAndDeleted()
+        Save(LogOn("admin", "123456"), "specialmanager.aspx", "txtSpecial", "先有专业")
         Dim t As Browser = NewTeacher("学生")
+        AddStudent(t, "S1002", "李四")
         AddStudent(t, "S1001", "张三")
         Assert.EndsWith("/studentview.aspx", t.Url.AbsolutePath)
         Assert.Contains(">张三<", t.Html)
@@ -32,10 +36,28 @@ Public Class TeacherPagesTests
         Assert.Matches("<input[^>]*btnSave[^>]*disabled", t.Html)
         t.Post(New Dictionary(Of String, String), P & "btnEdit")
         Assert.Contains("state=edit", t.Url.Query)
+        ' Another edit form opened meanwhile does not change which student this one saves.
+        LogOn("t学生", "123456").Get("studentadd.aspx?state=edit&action=edit&snum=S1002")
         t.Post(Browser.Form(P & "txtName", "张三丰"), P & "btnSave")
         Assert.Contains("alert('更新成功！')", t.Html)
+        ' A class cookie set by the browser does not open the other classes.
+        t.Cookies.Add(New Net.Cookie("class", "0", "/", SiteFixture.Root.Host))
         t.Get("studentview.aspx")
         Assert.Contains(">张三丰<", t.Html)
+        Assert.Contains(">李四<", t.Html)
+        Assert.DoesNotContain("ddlspecial", t.Html)
+
+        ' The administrator's edit form shows the student's own class, and the grade is kept by name.
+        Dim admin As Browser = LogOn("admin", "123456")
+        admin.Get("studentadd.aspx?action=edit&snum=S1001")
+        Assert.Matches("<option selected=""selected""[^>]*>班级学生</option>", admin.Html)
+        Dim saved As String = ClsPublic.StrConn
+        ClsPublic.StrConn = SiteFixture.ConnectionString
+        Try
+            Assert.Equal("24", New StudentInfo("S1001").gradename)
+        Finally
+            ClsPublic.StrConn = saved
+        End Try
         t.ClickInRow(">张三丰<", "删除")
         Assert.DoesNotContain("S1001", t.Html)
     End Sub
@@ -49,9 +71,13 @@ Public Class TeacherPagesTests
         AddStudent(t, "G1002", "乙")
         EnterGrades(t, "G1001", "85", "70")
         Assert.Equal("保存成功", t.TextOf(Lbl))
+        ' An empty box is marked and nothing is saved.
+        EnterGrades(t, "G1001", "", "10")
+        Assert.Matches("rfvGrade[^""]*""(?![^>]*hidden)[^>]*>\*<", t.Html)
         EnterGrades(t, "G1002", "60", "90")
         t.Get("gradeadd.aspx?snum=G1001")
         Assert.Contains("value=""85""", t.Html)
+        Assert.Contains("value=""70""", t.Html)
         EnterGrades(t, "G1001", "95", "70")
 
         t.Get("gradeview.aspx")

@@ -29,49 +29,44 @@ Partial Class Login
         '检查密码有效性
         If stu.login(stuName, pwd) = 1 Then
 
-            '用户名加入cookie
+            '用户名加入Session
             Dim cookieNname As HttpCookie = New HttpCookie("name")
             cookieNname.HttpOnly = True
             cookieNname.Value = stuName
-            Response.Cookies.Add(cookieNname)
-            '密码加入cookie
-            Dim cookiePwd As HttpCookie = New HttpCookie("pwd")
-            cookiePwd.HttpOnly = True
-            cookiePwd.Value = pwd
-            Response.Cookies.Add(cookiePwd)
+            Session("name") = cookieNname
 
             stu.getUser(stuName)
 
-            '专业加入cookie
+            '专业加入Session
             Dim cookiespecial As HttpCookie = New HttpCookie("special")
             cookiespecial.HttpOnly = True
             cookiespecial.Value = stu.specialid
-            Response.Cookies.Add(cookiespecial)
-            '专业名称加入cookie
+            Session("special") = cookiespecial
+            '专业名称加入Session
             Dim cookiespecialname As HttpCookie = New HttpCookie("specialname")
             cookiespecialname.HttpOnly = True
             cookiespecialname.Value = Server.UrlEncode(stu.specialty)
-            Response.Cookies.Add(cookiespecialname)
-            '年级加入cookie
+            Session("specialname") = cookiespecialname
+            '年级加入Session
             Dim cookiegrade As HttpCookie = New HttpCookie("grade")
             cookiegrade.HttpOnly = True
             cookiegrade.Value = stu.gradeid
-            Response.Cookies.Add(cookiegrade)
-            '年级加入cookie
+            Session("grade") = cookiegrade
+            '年级加入Session
             Dim cookiegradename As HttpCookie = New HttpCookie("gradename")
             cookiegradename.HttpOnly = True
             cookiegradename.Value = Server.UrlEncode(stu.gradename)
-            Response.Cookies.Add(cookiegradename)
-            '班级加入cookie
+            Session("gradename") = cookiegradename
+            '班级加入Session
             Dim cookieclass As HttpCookie = New HttpCookie("class")
             cookieclass.HttpOnly = True
             cookieclass.Value = stu.classid
-            Response.Cookies.Add(cookieclass)
-            '班级加入cookie
+            Session("class") = cookieclass
+            '班级加入Session
             Dim cookieclassname As HttpCookie = New HttpCookie("classname")
             cookieclassname.HttpOnly = True
             cookieclassname.Value = Server.UrlEncode(stu.classname)
-            Response.Cookies.Add(cookieclassname)
+            Session("classname") = cookieclassname
 
 
             '跳转网页

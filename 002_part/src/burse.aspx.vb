@@ -12,10 +12,12 @@ Partial Class burse
         If IsPostBack = False Then
             strschool = ClsPublic.getSchool()
 
+            If Session("startyear") Is Nothing Then Exit Sub
             strstart = Session("startyear").ToString().Trim()
             strterm = Session("term").ToString().Trim()
 
-            Dim cookyearid As HttpCookie = Request.Cookies("class")
+            Dim cookyearid As HttpCookie = Session("class")
+            If cookyearid Is Nothing Then Response.Redirect("login.aspx")
 
             If cookyearid.Value <> "0" Then
                 strClassid = cookyearid.Value
@@ -23,9 +25,9 @@ Partial Class burse
             End If
 
             ''获取班级名称       
-            Dim cookclass As HttpCookie = Request.Cookies("classname")
-            Dim cookgrade As HttpCookie = Request.Cookies("gradename")
-            Dim cookspecial As HttpCookie = Request.Cookies("specialname")
+            Dim cookclass As HttpCookie = Session("classname")
+            Dim cookgrade As HttpCookie = Session("gradename")
+            Dim cookspecial As HttpCookie = Session("specialname")
 
             strend = (CType(strstart, Integer) + 1).ToString().Trim()
 

@@ -4,11 +4,11 @@ Imports System.Text
 Partial Public Class continuation
     Inherits System.Web.UI.Page
     '连续三年班干部服务情况
-    Protected Shared strNum As String = "" '学号
-    Protected Shared strStart As String = "" '起始学年
-    Protected Shared strTerm As String = "" '学期
-    Protected Shared strEnd As String = "" '终止学年
-    Protected Shared DblSum As Double = 0
+    Protected strNum As String = "" '学号
+    Protected strStart As String = "" '起始学年
+    Protected strTerm As String = "" '学期
+    Protected strEnd As String = "" '终止学年
+    Protected DblSum As Double = 0
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -4,10 +4,10 @@ Imports System.Data
 Partial Public Class education
     Inherits System.Web.UI.Page
 
-    Protected Shared strNum As String = ""
-    Protected Shared strStart As String = ""
-    Protected Shared strTerm As String = ""
-    Protected Shared strEnd As String = ""
+    Protected strNum As String = ""
+    Protected strStart As String = ""
+    Protected strTerm As String = ""
+    Protected strEnd As String = ""
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Session("studynum") Is Nothing Then
             Exit Sub

@@ -45,8 +45,8 @@ Partial Public Class health
         ' Only the first returned row is shown; any further rows are ignored.
         Dim datas As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 19)
         If (datas.Tables(0).Rows.Count > 0) Then
-            Label1.Text = datas.Tables(0).Rows(0)("content").ToString.Trim
-            Label2.Text = datas.Tables(0).Rows(0)("prover").ToString.Trim
+            Label1.Text = Server.HtmlEncode(datas.Tables(0).Rows(0)("content").ToString.Trim)
+            Label2.Text = Server.HtmlEncode(datas.Tables(0).Rows(0)("prover").ToString.Trim)
             Label3.Text = datas.Tables(0).Rows(0)("addmark").ToString.Trim
             Label4.Text = datas.Tables(0).Rows(0)("submark").ToString.Trim
             Label5.Text = datas.Tables(0).Rows(0)("summark").ToString.Trim
@@ -89,8 +89,8 @@ Partial Public Class health
     End Sub
 
     Private Sub getSignInMorning()
-        ' Morning and class records are fetched separately and then paired by row position, not by
-        ' signweek, so both must come back in the same week order.
+        ' Morning and class records are fetched separately; each morning row is paired with the class
+        ' row of the same signweek.
         Dim morningDatas As DataSet = SigninInfo.getSignIns(strNum, "早操", strStart, strTerm)
         Dim classDatas As DataSet = SigninInfo.getSignIns(strNum, "上课", strStart, strTerm)
         Dim sw As String = ""
@@ -111,9 +111,9 @@ Partial Public Class health
         sw = sw & "			<td valign='top' style='width: 8%; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>"
         sw = sw & "	             &nbsp;</td>"
         sw = sw & "	</tr>"
-        ' Rows follow the morning count; classDatas needs at least as many rows or Rows(i) throws
-        ' IndexOutOfRangeException, and extra class rows are never shown.
+        ' Rows follow the morning weeks; a week with no class row shows an empty class cell.
         For i As Integer = 0 To morningDatas.Tables(0).Rows.Count - 1
+            Dim classRows() As DataRow = classDatas.Tables(0).Select("signweek='" & morningDatas.Tables(0).Rows(i)("signweek").ToString.Replace("'", "''") & "'")
             sw = sw & "	<tr>"
             ' Each data row repeats the header's seven cells with the same widths, so the columns
             ' stay aligned.
@@ -122,7 +122,7 @@ Partial Public Class health
             sw = sw & "			<td align='center' valign='top' style='width: 11%; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>"
             sw = sw & "			" & morningDatas.Tables(0).Rows(i)("mark").ToString.Trim & "</td>"
             sw = sw & "			<td align='center' valign='top' style='width: 10%; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>"
-            sw = sw & "			" & classDatas.Tables(0).Rows(i)("mark").ToString.Trim & "</td>"
+            sw = sw & "			" & If(classRows.Length > 0, classRows(0)("mark").ToString.Trim, "") & "</td>"
             sw = sw & "			<td valign='top' style='width: 10%; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>"
             sw = sw & "	            &nbsp;</td>"
             sw = sw & "			<td valign='top' style='width: 10%; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>"

@@ -25,21 +25,23 @@ Partial Class noBurse
         If Not IsPostBack Then
 
 
+            If Session("startyear") Is Nothing Then Exit Sub
             strstart = Session("startyear").ToString().Trim()
             strterm = Session("term").ToString().Trim()
 
 
-            Dim classcookie As System.Web.HttpCookie = Request.Cookies("class")
+            Dim classcookie As System.Web.HttpCookie = Session("class")
+            If classcookie Is Nothing Then Response.Redirect("login.aspx")
             If Not (classcookie.Value = "0") Then
                 strClassid = classcookie.Value
             End If
 
             lbltitle.Text = ""
             '绑定班级学生情况
-            Dim classnamecookie As System.Web.HttpCookie = Request.Cookies("classname")
-            Dim gradecookie As System.Web.HttpCookie = Request.Cookies("gradename")
-            Dim specialtycookie As System.Web.HttpCookie = Request.Cookies("specialname")
-            lblclass.Text = Server.UrlDecode(specialtycookie.Value) & Server.UrlDecode(gradecookie.Value) & "年级-" & Server.UrlDecode(classnamecookie.Value()) & "班"
+            Dim classnamecookie As System.Web.HttpCookie = Session("classname")
+            Dim gradecookie As System.Web.HttpCookie = Session("gradename")
+            Dim specialtycookie As System.Web.HttpCookie = Session("specialname")
+            lblclass.Text = HttpUtility.HtmlEncode(Server.UrlDecode(specialtycookie.Value)) & HttpUtility.HtmlEncode(Server.UrlDecode(gradecookie.Value)) & "年级-" & HttpUtility.HtmlEncode(Server.UrlDecode(classnamecookie.Value())) & "班"
 
             lbltitle.Text = "未享受奖学金、生活补助费名册"
             '查询班级总人数
@@ -94,7 +96,7 @@ Partial Class noBurse
             sb.Append("	<tr>                                                                                                                                                                                                                                                                                ")
             sb.Append("		<td width='142' colspan='2' valign='top' style='width: 106.5pt; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>                                                                                                   ")
             sb.Append("		<p class='MsoNormal' align='center' style='text-align: center'><b>                                                                                                                                                                                                              ")
-            sb.Append("		<span style='font-size: 14.0pt; font-family: 宋体'>" + ds.Tables(0).Rows(i).Item("name").ToString.Trim() + "</span></b></td>                                                                                                                                                                                                         ")
+            sb.Append("		<span style='font-size: 14.0pt; font-family: 宋体'>" + HttpUtility.HtmlEncode(ds.Tables(0).Rows(i).Item("name").ToString.Trim()) + "</span></b></td>                                                                                                                                                                                                         ")
             sb.Append("		<td width='142' colspan='3' valign='top' style='width: 106.5pt; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>  ")
             sb.Append("		<p class='MsoNormal' align='center' style='text-align: center'><b>                                                                                                                                                                                                              ")
             sb.Append("		<span style='font-size: 14.0pt; font-family: 宋体'></span></b></td>                                                                                                                                                                                                         ")
@@ -112,7 +114,7 @@ Partial Class noBurse
             Else
                 sb.Append("		<td width='142' colspan='3' valign='top' style='width: 106.55pt; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'> ")
                 sb.Append("		<p class='MsoNormal' align='center' style='text-align: center'><b>                                                                                                                                                                                                              ")
-                sb.Append("		<span style='font-size: 14.0pt; font-family: 宋体'>" + ds.Tables(0).Rows(i).Item("name").ToString.Trim() + "</span></b></td>                                                                                                                                                                                                         ")
+                sb.Append("		<span style='font-size: 14.0pt; font-family: 宋体'>" + HttpUtility.HtmlEncode(ds.Tables(0).Rows(i).Item("name").ToString.Trim()) + "</span></b></td>                                                                                                                                                                                                         ")
                 sb.Append("		<td width='142' colspan='2' valign='top' style='width: 106.55pt; border-left: medium none; border-right: 1.0pt solid black; border-top: 1.0pt solid black; border-bottom: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'> ")
                 sb.Append("		<p class='MsoNormal' align='center' style='text-align: center'><b>                                                                                                                                                                                                              ")
                 sb.Append("		<span style='font-size: 14.0pt; font-family: 宋体'></span></b></td>                                                                                                                                                                                                         ")

@@ -6,7 +6,7 @@ Public Class MasterPage
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim szUserName As HttpCookie = Request.Cookies("name")
+            Dim szUserName As HttpCookie = Session("name")
             If szUserName Is Nothing Then
                 Response.Redirect("login.aspx")
             End If

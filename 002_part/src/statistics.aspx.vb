@@ -12,10 +12,12 @@ Partial Class statistics
         If IsPostBack = False Then
             strschool = ClsPublic.getSchool()
 
+            If Session("startyear") Is Nothing Then Exit Sub
             strstart = Session("startyear").ToString().Trim()
             strterm = Session("term").ToString().Trim()
 
-            Dim cookyearid As HttpCookie = Request.Cookies("class")
+            Dim cookyearid As HttpCookie = Session("class")
+            If cookyearid Is Nothing Then Response.Redirect("login.aspx")
 
             If cookyearid.Value <> "0" Then
                 strClassid = cookyearid.Value
@@ -34,9 +36,9 @@ Partial Class statistics
 
 
             ''获取班级名称       
-            Dim cookclass As HttpCookie = Request.Cookies("classname")
-            Dim cookgrade As HttpCookie = Request.Cookies("gradename")
-            Dim cookspecial As HttpCookie = Request.Cookies("specialname")
+            Dim cookclass As HttpCookie = Session("classname")
+            Dim cookgrade As HttpCookie = Session("gradename")
+            Dim cookspecial As HttpCookie = Session("specialname")
 
             lblClass.Text = HttpUtility.HtmlEncode(Server.UrlDecode(cookspecial.Value)) & HttpUtility.HtmlEncode(Server.UrlDecode(cookgrade.Value)) & "年级-" & HttpUtility.HtmlEncode(Server.UrlDecode(cookclass.Value)) & "班  人数：" & HttpUtility.HtmlEncode(strstudentnum) & "  班主任：" & HttpUtility.HtmlEncode(strTeacher)
 

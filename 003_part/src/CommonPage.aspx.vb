@@ -17,7 +17,8 @@ Partial Public Class CommonPage
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim cookie As System.Web.HttpCookie = Request.Cookies("class")
+            Dim cookie As System.Web.HttpCookie = Session("class")
+            If cookie Is Nothing Then Response.Redirect("login.aspx")
 
             If cookie.Value <> "0" Then
                 ddlstudynum.DataSource = StudentInfo.getStudentInfos(cookie.Value.Trim)

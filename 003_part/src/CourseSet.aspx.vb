@@ -38,7 +38,8 @@ Partial Class CourseSet
             ddlclass.Items.Clear()
             If ddlspecial.SelectedIndex <> -1 Then
                 Dim ck As HttpCookie
-                ck = Request.Cookies("special")
+                ck = Session("special")
+                If ck Is Nothing Then Response.Redirect("login.aspx")
                 If Not ck.Value = "0" Then
                     ddlspecial.Enabled = False
                     ddlspecial.SelectedValue = ck.Value.Trim()
@@ -49,7 +50,7 @@ Partial Class CourseSet
                 ddlgrade.DataBind()
                 If ddlgrade.SelectedIndex <> -1 Then
                     Dim ck2 As HttpCookie
-                    ck2 = Request.Cookies("grade")
+                    ck2 = Session("grade")
                     If Not ck2.Value = "0" Then
                         ddlgrade.Enabled = False
                         ddlgrade.SelectedValue = ck2.Value.Trim()
@@ -60,7 +61,7 @@ Partial Class CourseSet
                     ddlclass.DataBind()
                     If ddlclass.SelectedIndex <> -1 Then
                         Dim ck3 As HttpCookie
-                        ck3 = Request.Cookies("class")
+                        ck3 = Session("class")
                         If Not ck3.Value = "0" Then
                             ddlclass.Enabled = False
                             ddlclass.SelectedValue = ck3.Value.Trim()

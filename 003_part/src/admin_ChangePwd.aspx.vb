@@ -12,8 +12,9 @@ Partial Public Class admin_ChangePwd
         Dim s As UserInfo
         Dim newpwd As String
 
+        If Session("name") Is Nothing Then Response.Redirect("login.aspx")
         s = New UserInfo
-        If Me.TxtPwdOld.Text.Trim <> Request.Cookies("pwd").Value.Trim Then
+        If s.login(Session("name").Value.Trim, Me.TxtPwdOld.Text.Trim) <> 1 Then
             lblTs.Text = "原密码错误!"
             Exit Sub
         End If
@@ -22,7 +23,7 @@ Partial Public Class admin_ChangePwd
             Exit Sub
         End If
         newpwd = Me.TxtPwdNew1.Text.Trim
-        sId = Request.Cookies("name").Value.Trim
+        sId = Session("name").Value.Trim
         If s.Changepassword(newpwd, sId) Then
             lblTs.Text = "修改成功！"
         End If

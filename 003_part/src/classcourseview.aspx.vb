@@ -14,7 +14,8 @@ Partial Class ClassCourseView
             ddlgrade.Visible = False
             ddlspecial.Visible = False
             btnSearch.Visible = False
-            Dim cki As HttpCookie = Request.Cookies("class")
+            Dim cki As HttpCookie = Session("class")
+            If cki Is Nothing Then Response.Redirect("login.aspx")
             If cki.Value <> "0" Then
                 GridViewCourses.DataSource = courseclass.getCourseClasses(cki.Value)
                 GridViewCourses.DataBind()

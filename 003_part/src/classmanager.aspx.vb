@@ -42,9 +42,10 @@ Partial Class classManager
 
                     If Not (cls Is Nothing) Then
                         txtclass.Text = cls.classname
-                        ' Specialty is selected before grade, matching how the two lists are
-                        ' filled.
+                        ' Specialty is selected before grade, and the grade list is filled
+                        ' again for that specialty.
                         ddlspecial.SelectedValue = cls.specialid
+                        ddlspecial_SelectedIndexChanged(ddlspecial, EventArgs.Empty)
                         ddlgrade.SelectedValue = cls.gradeid
                     End If
                 End If

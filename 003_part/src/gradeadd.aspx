@@ -9,7 +9,9 @@
             <asp:BoundField DataField="termdate" HeaderText="学期" />
             <asp:BoundField DataField="classcourseid" HeaderText="课程编号" />
             <asp:BoundField DataField="course" HeaderText="课程" />
-            <asp:TemplateField HeaderText="成绩"><ItemTemplate><asp:TextBox ID="txtGrade" runat="server" Width="50" Text='<%# Eval("grade") %>'></asp:TextBox></ItemTemplate></asp:TemplateField>
+            <asp:TemplateField HeaderText="成绩"><ItemTemplate><asp:TextBox ID="txtGrade" runat="server" Width="50" Text='<%# Eval("grade") %>'></asp:TextBox>
+                <asp:RequiredFieldValidator ID="rfvGrade" runat="server" ControlToValidate="txtGrade" ErrorMessage="*"></asp:RequiredFieldValidator>
+                <asp:CompareValidator ID="cvGrade" runat="server" ControlToValidate="txtGrade" Operator="DataTypeCheck" Type="Integer" ErrorMessage="*"></asp:CompareValidator></ItemTemplate></asp:TemplateField>
         </Columns>
     </asp:GridView>
     <asp:Button ID="btnsave" runat="server" Text="保存" />

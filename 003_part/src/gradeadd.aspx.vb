@@ -19,6 +19,7 @@ Partial Public Class gradeAdd
 
 
     Protected Sub btnsave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnsave.Click
+        If Not IsValid Then Return
 
         Dim _gradeText As String = "", _tempText As String = ""
         Dim _flag As Boolean

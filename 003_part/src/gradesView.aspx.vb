@@ -9,7 +9,8 @@ Partial Public Class gradesView
     Inherits ClsPublic
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim cookie As System.Web.HttpCookie = Request.Cookies("class")
+            Dim cookie As System.Web.HttpCookie = Session("class")
+            If cookie Is Nothing Then Response.Redirect("login.aspx")
 
             If cookie.Value <> "0" Then
                 GridViewGrades.DataSource = StudentGrades.getClaassGrades(cookie.Value.Trim)

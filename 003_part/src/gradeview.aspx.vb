@@ -12,7 +12,8 @@ Partial Class gradeview
 
             txtStart.Text = Now.Date.Year.ToString.Trim
 
-            Dim cookie As System.Web.HttpCookie = Request.Cookies("class")
+            Dim cookie As System.Web.HttpCookie = Session("class")
+            If cookie Is Nothing Then Response.Redirect("login.aspx")
 
             If cookie.Value <> "0" Then
                 ddlstudynum.DataSource = StudentInfo.getStudentInfos(cookie.Value.Trim)

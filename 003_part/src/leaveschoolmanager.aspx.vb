@@ -5,7 +5,8 @@ Partial Public Class LeaveSchoolManager
     Inherits ClsPublic
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If (Not IsPostBack) Then
-            Dim cookieclass As HttpCookie = Request.Cookies("class")
+            Dim cookieclass As HttpCookie = Session("class")
+            If cookieclass Is Nothing Then Response.Redirect("login.aspx")
             If cookieclass.Value <> "0" Then
                 GridViewUsers.DataSource = LeavesSchoolInfo.getclassLeaves(cookieclass.Value.Trim())
                 GridViewUsers.DataBind()

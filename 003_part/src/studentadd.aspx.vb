@@ -3,7 +3,7 @@ Imports System.Web.UI.WebControls
 
 Partial Public Class StudentAdd
     Inherits ClsPublic
-    Protected Shared student As StudentInfo
+    Protected student As StudentInfo
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
 
@@ -23,7 +23,8 @@ Partial Public Class StudentAdd
             ddlclass.Items.Clear()
             If (ddlSpecialty.SelectedIndex <> -1) Then
 
-                Dim cokspe As HttpCookie = Request.Cookies("special")
+                Dim cokspe As HttpCookie = Session("special")
+                If cokspe Is Nothing Then Response.Redirect("login.aspx")
 
                 If cokspe.Value <> "0" Then
                     ddlSpecialty.Enabled = False
@@ -36,7 +37,7 @@ Partial Public Class StudentAdd
                 ddlGrade.DataBind()
 
                 If (ddlGrade.SelectedIndex <> -1) Then
-                    Dim cokgra As HttpCookie = Request.Cookies("grade")
+                    Dim cokgra As HttpCookie = Session("grade")
                     If cokgra.Value <> "0" Then
                         ddlGrade.Enabled = False
                         ddlGrade.SelectedValue = cokgra.Value.Trim()
@@ -47,7 +48,7 @@ Partial Public Class StudentAdd
                     ddlclass.DataValueField = "classid"
                     ddlclass.DataBind()
                     If (ddlclass.SelectedIndex <> -1) Then
-                        Dim cokclass As HttpCookie = Request.Cookies("class")
+                        Dim cokclass As HttpCookie = Session("class")
                         If cokclass.Value <> "0" Then
                             ddlclass.Enabled = False
                             ddlclass.SelectedValue = cokclass.Value.Trim()
@@ -78,11 +79,13 @@ Partial Public Class StudentAdd
                 txtDorm.Text = student.dorm
                 txtFamilyAddress.Text = student.familyads
                 txtFamilyDetail.Text = student.familyinfo
-                ddlGrade.Text = student.gradename
+                ddlGrade.SelectedIndex = ddlGrade.Items.IndexOf(ddlGrade.Items.FindByText(student.gradename))
                 ddlNation.SelectedValue = CStr(student.nationid)
                 ddlSex.SelectedValue = CStr(student.sex)
                 ddlSpecialty.SelectedValue = CStr(student.specialid)
+                ddlSpecialty_SelectedIndexChanged(ddlSpecialty, EventArgs.Empty)
                 ddlGrade.SelectedValue = CStr(student.gradeid)
+                ddlGrade_SelectedIndexChanged(ddlGrade, EventArgs.Empty)
                 ddlclass.SelectedValue = CStr(student.classid)
 
             End If
@@ -96,6 +99,7 @@ Partial Public Class StudentAdd
             Return
         End If
         If Request("state") = "edit" Then
+            student = New StudentInfo(Request("snum"))
             student.studentNum = txtStudyNum.Text.Trim()
             student.name = txtName.Text.Trim()
             student.address = txtAddress.Text.Trim()
@@ -104,7 +108,7 @@ Partial Public Class StudentAdd
             student.dorm = txtDorm.Text.Trim()
             student.familyads = txtFamilyAddress.Text.Trim()
             student.familyinfo = txtFamilyDetail.Text.Trim()
-            student.gradename = ddlGrade.Text.Trim()
+            student.gradename = ddlGrade.SelectedItem.Text.Trim()
             student.nationid = CInt(ddlNation.SelectedValue.Trim())
             student.sex = CInt(ddlSex.SelectedValue.Trim())
             student.classid = CInt(ddlclass.SelectedValue.Trim())
@@ -130,7 +134,7 @@ Partial Public Class StudentAdd
         student.dorm = txtDorm.Text.Trim()
         student.familyads = txtFamilyAddress.Text.Trim()
         student.familyinfo = txtFamilyDetail.Text.Trim()
-        student.gradename = ddlGrade.Text.Trim()
+        student.gradename = ddlGrade.SelectedItem.Text.Trim()
         student.nationid = CInt(ddlNation.SelectedValue.Trim())
         student.sex = CInt(ddlSex.SelectedValue.Trim())
         student.classid = CInt(ddlclass.SelectedValue.Trim())

@@ -60,7 +60,8 @@ Partial Class userManager
                     ddlclass.DataBind()
                 End If
             End If
-            If Request("id") IsNot Nothing Then
+            ' Only the reset link of this page's own list resets a password.
+            If Request("id") IsNot Nothing AndAlso Request.UrlReferrer IsNot Nothing AndAlso Request.UrlReferrer.Authority = Request.Url.Authority Then
                 Try
                     UserInfo.pwdReset(Request("id"))
                     Response.Redirect("usermanager.aspx")
