@@ -1,4 +1,4 @@
-''' <summary>Jobs 1-11: login, logout, menus and the administrator's pages, through the running site.</summary>
+''' <summary>Login, logout, menus and the administrator's pages, through the running site.</summary>
 <Collection("site")>
 Public Class AdminPagesTests
     <Fact>

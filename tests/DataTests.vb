@@ -1,4 +1,4 @@
-''' <summary>Job 32: the data calls that no page makes, through the 001_part classes as the site calls them.</summary>
+''' <summary>The data calls that no page makes, through the 001_part classes as the site calls them.</summary>
 <Collection("db")>
 Public Class DataTests
     Private Const Year As String = "2025-2026"

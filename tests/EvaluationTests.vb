@@ -1,4 +1,4 @@
-''' <summary>Jobs 22-31: the evaluation hub, its details, the five reports and the class tables.</summary>
+''' <summary>The evaluation hub, its details, the five reports and the class tables.</summary>
 <Collection("site")>
 Public Class EvaluationTests
     Implements IClassFixture(Of EvaluationTests.ClassData)

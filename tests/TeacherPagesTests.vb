@@ -1,4 +1,4 @@
-''' <summary>Jobs 12-21: a class teacher's pages, through the running site.</summary>
+''' <summary>A class teacher's pages, through the running site.</summary>
 <Collection("site")>
 Public Class TeacherPagesTests
     Private Const Lbl As String = "ctl00_ContentPlaceHolder1_lblts"
