@@ -1,4 +1,3 @@
-Imports Common
 Imports System.Web.UI.WebControls
 
 Partial Public Class SpecialManager

@@ -1,6 +1,5 @@
 Imports System.web.UI
 Imports System.web.UI.WebControls
-Imports System.util
 
 Partial Class classManager
     Inherits ClsPublic

@@ -1,5 +1,4 @@
 Imports Microsoft.VisualBasic
-Imports System.util
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 
