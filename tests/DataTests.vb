@@ -35,7 +35,7 @@ Public Class DataTests
     Private Shared Sub Grade(ByVal num As String, ByVal classCourseId As Integer, ByVal mark As Integer)
         Dim g As New StudentGrades()
         g.studynum = num
-        g.courseid = classCourseId
+        g.classcourseid = classCourseId
         g.grade = mark
         g.saveGrade()
     End Sub

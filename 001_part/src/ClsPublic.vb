@@ -45,15 +45,15 @@ Public Class ClsPublic
 
     Public Shared Function getSchool() As String
         Dim ds As DataSet
-        Dim strsql, sqlstring As String
+        Dim strsql, schoolname As String
         strsql = ""
-        sqlstring = ""
+        schoolname = ""
         strsql = "select * from tb_paras where type='学院名称' "
         ds = SqlHelper.ExecuteDataset(ClsPublic.StrConn, CommandType.Text, strsql)
         If ds.Tables(0).Rows.Count > 0 Then
-            sqlstring = ds.Tables(0).Rows(0)("content").ToString.Trim
+            schoolname = ds.Tables(0).Rows(0)("content").ToString.Trim
         End If
-        Return sqlstring
+        Return schoolname
     End Function
 
     Public Shared Function getGradeInfo(ByVal strclassid As String) As DataSet

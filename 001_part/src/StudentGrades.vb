@@ -9,17 +9,14 @@ Public Class StudentGrades
 
     Private _id As Integer
     Private _studynum As String
-    Private _courseid As Integer
+    Private _classcourseid As Integer
     Private _grade As Integer
     Public Sub New()
 
     End Sub
 
-    ''' <summary>
-    ''' The argument is matched against the id column of tb_studygrade, not against a study number.
-    ''' </summary>
-    Public Sub New(ByVal studyNum As String)
-        Call getGrade(studyNum)
+    Public Sub New(ByVal strID As String)
+        Call getGrade(strID)
     End Sub
     Public Property id() As Integer
         Get
@@ -39,15 +36,12 @@ Public Class StudentGrades
         End Set
     End Property
 
-    ''' <summary>
-    ''' Holds a tb_classandcourseandterm id, stored in the classcourseid column, not a tb_course id.
-    ''' </summary>
-    Public Property courseid() As Integer
+    Public Property classcourseid() As Integer
         Get
-            Return Me._courseid
+            Return Me._classcourseid
         End Get
         Set(ByVal value As Integer)
-            Me._courseid = value
+            Me._classcourseid = value
         End Set
     End Property
 
@@ -69,7 +63,7 @@ Public Class StudentGrades
         strsql += " values(@studynum,@courseid,@grade) "
         SqlHelper.ExecuteNonQuery(ClsPublic.StrConn, CommandType.Text, strsql, _
             New SqlClient.SqlParameter("@studynum", If(Me._studynum, "")), _
-            New SqlClient.SqlParameter("@courseid", Me._courseid), _
+            New SqlClient.SqlParameter("@courseid", Me._classcourseid), _
             New SqlClient.SqlParameter("@grade", Me._grade))
     End Sub
     ''' <summary>
@@ -96,7 +90,7 @@ Public Class StudentGrades
 
         Return SqlHelper.ExecuteDataset(ClsPublic.StrConn, CommandType.Text, strsql)
     End Function
-    Public Shared Function getClaassGrades(ByVal strClassid As String) As DataSet
+    Public Shared Function getClassGrades(ByVal strClassid As String) As DataSet
         Dim strsql As String = ""
         strsql = " select a.studynum,a.name,avg(isnull(d.grade,0)) as avggrade from tb_student a " & vbCrLf
         strsql += " left join tb_classandcourseandterm b on a.classid=b.classid " & vbCrLf
@@ -206,7 +200,7 @@ Public Class StudentGrades
         If dr.Read Then
             Me._id = dr("id")
             Me._studynum = dr("studynum")
-            Me._courseid = dr("classcourseid")
+            Me._classcourseid = dr("classcourseid")
             Me._grade = dr("grade")
         End If
         dr.Close()

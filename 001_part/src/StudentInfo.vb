@@ -31,8 +31,8 @@ Public Class StudentInfo
     ''' Loads by study number. If none matches, every field keeps its default and studentNum stays
     ''' Nothing.
     ''' </summary>
-    Public Sub New(ByVal studengNum As String)
-        Call getStudentInfo(studengNum)
+    Public Sub New(ByVal strNum As String)
+        Call getStudentInfo(strNum)
     End Sub
     Public Property studentNum() As String
         Get

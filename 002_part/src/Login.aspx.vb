@@ -20,52 +20,52 @@ Partial Class Login
             Exit Sub
         End If
 
-        Dim stuName As String = TxtName.Text.Replace("'", "")
+        Dim userName As String = TxtName.Text.Replace("'", "")
         Dim pwd As String = Txtpassword.Text.Replace("'", "")
 
-        Dim stu As UserInfo = New UserInfo()
+        Dim account As UserInfo = New UserInfo()
 
 
         '检查密码有效性
-        If stu.login(stuName, pwd) = 1 Then
+        If account.login(userName, pwd) = 1 Then
 
             '用户名加入Session
-            Dim cookieNname As HttpCookie = New HttpCookie("name")
-            cookieNname.HttpOnly = True
-            cookieNname.Value = stuName
-            Session("name") = cookieNname
+            Dim cookieName As HttpCookie = New HttpCookie("name")
+            cookieName.HttpOnly = True
+            cookieName.Value = userName
+            Session("name") = cookieName
 
-            stu.getUser(stuName)
+            account.getUser(userName)
 
             '专业加入Session
             Dim cookiespecial As HttpCookie = New HttpCookie("special")
             cookiespecial.HttpOnly = True
-            cookiespecial.Value = stu.specialid
+            cookiespecial.Value = account.specialid
             Session("special") = cookiespecial
             '专业名称加入Session
             Dim cookiespecialname As HttpCookie = New HttpCookie("specialname")
             cookiespecialname.HttpOnly = True
-            cookiespecialname.Value = Server.UrlEncode(stu.specialty)
+            cookiespecialname.Value = Server.UrlEncode(account.specialty)
             Session("specialname") = cookiespecialname
             '年级加入Session
             Dim cookiegrade As HttpCookie = New HttpCookie("grade")
             cookiegrade.HttpOnly = True
-            cookiegrade.Value = stu.gradeid
+            cookiegrade.Value = account.gradeid
             Session("grade") = cookiegrade
             '年级加入Session
             Dim cookiegradename As HttpCookie = New HttpCookie("gradename")
             cookiegradename.HttpOnly = True
-            cookiegradename.Value = Server.UrlEncode(stu.gradename)
+            cookiegradename.Value = Server.UrlEncode(account.gradename)
             Session("gradename") = cookiegradename
             '班级加入Session
             Dim cookieclass As HttpCookie = New HttpCookie("class")
             cookieclass.HttpOnly = True
-            cookieclass.Value = stu.classid
+            cookieclass.Value = account.classid
             Session("class") = cookieclass
             '班级加入Session
             Dim cookieclassname As HttpCookie = New HttpCookie("classname")
             cookieclassname.HttpOnly = True
-            cookieclassname.Value = Server.UrlEncode(stu.classname)
+            cookieclassname.Value = Server.UrlEncode(account.classname)
             Session("classname") = cookieclassname
 
 

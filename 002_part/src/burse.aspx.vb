@@ -16,11 +16,11 @@ Partial Class burse
             strstart = Session("startyear").ToString().Trim()
             strterm = Session("term").ToString().Trim()
 
-            Dim cookyearid As HttpCookie = Session("class")
-            If cookyearid Is Nothing Then Response.Redirect("login.aspx")
+            Dim cookclassid As HttpCookie = Session("class")
+            If cookclassid Is Nothing Then Response.Redirect("login.aspx")
 
-            If cookyearid.Value <> "0" Then
-                strClassid = cookyearid.Value
+            If cookclassid.Value <> "0" Then
+                strClassid = cookclassid.Value
 
             End If
 

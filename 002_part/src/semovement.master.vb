@@ -6,14 +6,14 @@ Public Class MasterPage
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim szUserName As HttpCookie = Session("name")
-            If szUserName Is Nothing Then
+            Dim cookieName As HttpCookie = Session("name")
+            If cookieName Is Nothing Then
                 Response.Redirect("login.aspx")
             End If
             lblschool.Text = ClsPublic.getSchool()
 
             ''检查权限，并设置管理菜单可见性
-            If ClsPublic.getAuthor(szUserName.Value.Trim()) = "是" Then
+            If ClsPublic.getAuthor(cookieName.Value.Trim()) = "是" Then
                 manager.Visible = True
                 infoManager.Visible = False
                 paraDefine.Visible = True

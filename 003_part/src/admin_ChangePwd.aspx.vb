@@ -8,13 +8,13 @@ Partial Public Class admin_ChangePwd
 
 #Region "修改密码"
     Protected Sub BtnModySec_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnModySec.Click
-        Dim sId As String
-        Dim s As UserInfo
+        Dim userName As String
+        Dim account As UserInfo
         Dim newpwd As String
 
         If Session("name") Is Nothing Then Response.Redirect("login.aspx")
-        s = New UserInfo
-        If s.login(Session("name").Value.Trim, Me.TxtPwdOld.Text.Trim) <> 1 Then
+        account = New UserInfo
+        If account.login(Session("name").Value.Trim, Me.TxtPwdOld.Text.Trim) <> 1 Then
             lblTs.Text = "原密码错误!"
             Exit Sub
         End If
@@ -23,8 +23,8 @@ Partial Public Class admin_ChangePwd
             Exit Sub
         End If
         newpwd = Me.TxtPwdNew1.Text.Trim
-        sId = Session("name").Value.Trim
-        If s.Changepassword(newpwd, sId) Then
+        userName = Session("name").Value.Trim
+        If account.Changepassword(newpwd, userName) Then
             lblTs.Text = "修改成功！"
         End If
     End Sub

@@ -21,22 +21,22 @@ Partial Public Class gradeAdd
     Protected Sub btnsave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnsave.Click
         If Not IsValid Then Return
 
-        Dim _gradeText As String = "", _tempText As String = ""
-        Dim _flag As Boolean
+        Dim gradeText As String = "", _tempText As String = ""
+        Dim hasGrades As Boolean
         If StudentGrades.IsExistGrades(txtstudyNum.Text.Trim()) Then
-            _flag = True
+            hasGrades = True
         Else
-            _flag = False
+            hasGrades = False
         End If
         For i As Integer = 0 To GridViewCourse.Rows.Count - 1
             cls = New StudentGrades()
-            _gradeText = CType(GridViewCourse.Rows(i).FindControl("txtGrade"), TextBox).Text.Trim()
-            cls.grade = CInt(_gradeText)
+            gradeText = CType(GridViewCourse.Rows(i).FindControl("txtGrade"), TextBox).Text.Trim()
+            cls.grade = CInt(gradeText)
             cls.id = CInt(GridViewCourse.Rows(i).Cells(0).Text.Trim())
-            cls.courseid = CInt(GridViewCourse.Rows(i).Cells(3).Text.Trim())
+            cls.classcourseid = CInt(GridViewCourse.Rows(i).Cells(3).Text.Trim())
             cls.studynum = txtstudyNum.Text.Trim()
             Try
-                If _flag Then
+                If hasGrades Then
                     cls.UpdateGrade()
 
                 Else

@@ -13,7 +13,7 @@ Partial Public Class gradesView
             If cookie Is Nothing Then Response.Redirect("login.aspx")
 
             If cookie.Value <> "0" Then
-                GridViewGrades.DataSource = StudentGrades.getClaassGrades(cookie.Value.Trim)
+                GridViewGrades.DataSource = StudentGrades.getClassGrades(cookie.Value.Trim)
                 GridViewGrades.DataBind()
             End If
         End If
