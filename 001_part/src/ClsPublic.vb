@@ -58,7 +58,7 @@ Public Class ClsPublic
 
     Public Shared Function getGradeInfo(ByVal strclassid As String) As DataSet
         Dim ds As DataSet
-        Dim strsql As Object
+        Dim strsql As String
         strsql = ""
         strsql = "select isnull(count(a.studynum),0) as studentNum,isnull(b.realname,'') as teacher "
         strsql = strsql & " from tb_student a "

@@ -75,7 +75,7 @@ Public Class StudentGrades
         strsql += " where id=@id"
         SqlHelper.ExecuteNonQuery(ClsPublic.StrConn, CommandType.Text, strsql, _
             New SqlClient.SqlParameter("@grade", Me._grade), _
-            New SqlClient.SqlParameter("@id", CStr(Me._id)))
+            New SqlClient.SqlParameter("@id", Me._id))
     End Sub
     Public Shared Function getGrades() As DataSet
         Dim strsql As String = ""

@@ -85,8 +85,8 @@ Public Class courseclass
         strsql = " insert into tb_ClassAndCourseAndTerm(courseid,classid,termyear,termdate,teacher,telphone)"
         strsql += " values(@courseid,@classid,@termyear,@termdate,@teacher,@telphone) "
         SqlHelper.ExecuteNonQuery(ClsPublic.StrConn, CommandType.Text, strsql, _
-            New SqlClient.SqlParameter("@courseid", CStr(Me._courseid)), _
-            New SqlClient.SqlParameter("@classid", CStr(Me._classid)), _
+            New SqlClient.SqlParameter("@courseid", Me._courseid), _
+            New SqlClient.SqlParameter("@classid", Me._classid), _
             New SqlClient.SqlParameter("@termyear", If(Me._termyear, "")), _
             New SqlClient.SqlParameter("@termdate", If(Me._termdate, "")), _
             New SqlClient.SqlParameter("@teacher", If(Me._teacher, "")), _

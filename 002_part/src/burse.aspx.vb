@@ -5,8 +5,7 @@ Imports System.Web
 Partial Class burse
     Inherits System.Web.UI.Page
 
-    Dim strschool = "", strClassid = "", strstart = "", strterm = "", strend = "", strstudentnum = ""
-    Dim strTeacher As String = ""
+    Dim strschool = "", strClassid = "", strstart = "", strterm = "", strend = ""
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         If IsPostBack = False Then

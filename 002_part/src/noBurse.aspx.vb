@@ -14,12 +14,9 @@ Partial Class noBurse
 
     Inherits System.Web.UI.Page
 
-    Dim strschool = ""
     Dim strClassid = ""
     Dim strstart = ""
     Dim strterm = ""
-    Dim strstudentnum = ""
-    Dim strTeacher As String = ""
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then

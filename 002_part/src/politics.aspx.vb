@@ -6,20 +6,14 @@ Partial Public Class politics
     Protected strStart As String = ""
     Protected strTerm As String = ""
     Protected strEnd As String = ""
-    Private studyNum As String = ""
-    Private startYear As String = ""
-    Private termNo As String = ""
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Session("studynum") Is Nothing Then
             Exit Sub
         End If
-        studyNum = Session("studynum").ToString().Trim()
-        startYear = Session("startyear").ToString().Trim()
-        termNo = Session("term").ToString().Trim()
-        strNum = studyNum
-        strStart = startYear
-        strTerm = termNo
-        strEnd = (CInt(startYear) + 1).ToString().Trim()
+        strNum = Session("studynum").ToString().Trim()
+        strStart = Session("startyear").ToString().Trim()
+        strTerm = Session("term").ToString().Trim()
+        strEnd = (CInt(strStart) + 1).ToString().Trim()
         getCommInfo1()
         getCommInfo2()
         getCommInfo3()
@@ -30,7 +24,7 @@ Partial Public Class politics
     End Sub
     Private Sub getCommInfo1()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 1)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 1)
         sb.Append("<table width='100%' border='0' cellspacing='0' cellpadding='0'>")
         sb.Append("<tr>")
         sb.Append("		<td width='12%' valign='top' style='width: 12.88%; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>")
@@ -79,7 +73,7 @@ Partial Public Class politics
     End Sub
     Private Sub getCommInfo2()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 2)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 2)
         sb.Append("<table width='100%' class='MsoNormalTable' border='1' cellspacing='0' cellpadding='0' style='border-style:solid; border-width:1px; border-collapse: collapse; padding-left:4px; padding-right:4px; padding-top:1px; padding-bottom:1px' id='table4' bordercolor='#000000'>")
         For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
             sb.Append("<tr>")
@@ -105,11 +99,11 @@ Partial Public Class politics
         Next
         sb.Append("</table>")
         td2.InnerHtml = sb.ToString().Trim()
-        lbl1.Text = CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 1)) + CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 2))
+        lbl1.Text = CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 1)) + CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 2))
     End Sub
     Private Sub getCommInfo3()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 3)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 3)
         sb.Append("<table width='100%' class='MsoNormalTable' border='1' cellspacing='0' cellpadding='0' style='border-style:solid; border-width:1px; border-collapse: collapse; padding-left:4px; padding-right:4px; padding-top:1px; padding-bottom:1px' id='table4' bordercolor='#000000'>")
         sb.Append("<tr>")
         sb.Append("		<td width='12%' valign='top' style='width: 12.88%; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>")
@@ -155,11 +149,11 @@ Partial Public Class politics
         Next
         sb.Append("</table>")
         td3.InnerHtml = sb.ToString().Trim()
-        lbl2.Text = CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 3))
+        lbl2.Text = CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 3))
     End Sub
     Private Sub getCommInfo4()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 4)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 4)
         sb.Append("<table width='100%' class='MsoNormalTable' border='1' cellspacing='0' cellpadding='0' style='border-style:solid; border-width:1px; border-collapse: collapse; padding-left:4px; padding-right:4px; padding-top:1px; padding-bottom:1px' id='table4' bordercolor='#000000'>")
         sb.Append("			<tr>                                                                                                                                                                                                                                                                                 ")
         sb.Append("				<td width='12%' valign='top' style='width: 12.88%; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm; height: 18px;'>                                                                                                  ")
@@ -205,11 +199,11 @@ Partial Public Class politics
         Next
         sb.Append("		</table>                                                                                                                                                                                                                                                                                 ")
         td4.InnerHtml = sb.ToString().Trim()
-        lbl3.Text = CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 4))
+        lbl3.Text = CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 4))
     End Sub
     Private Sub getCommInfo5()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 5)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 5)
         sb.Append("<table width='100%' class='MsoNormalTable' border='1' cellspacing='0' cellpadding='0' style='border-style:solid; border-width:1px; border-collapse: collapse; padding-left:4px; padding-right:4px; padding-top:1px; padding-bottom:1px' id='table4' bordercolor='#000000'>")
         sb.Append("	<tr>                                                                                                                                                                                                                                                                                          ")
         sb.Append("		<td width='12%' valign='top' style='width: 12.88%; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>                                                                                                                          ")
@@ -265,11 +259,11 @@ Partial Public Class politics
         Next
         sb.Append("</table>                                                                                                                                                                                                                                                                                         ")
         td5.InnerHtml = sb.ToString().Trim()
-        lbl4.Text = CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 5))
+        lbl4.Text = CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 5))
     End Sub
     Private Sub getCommInfo6()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 6)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 6)
         sb.Append("<table width='100%' border='0' cellspacing='0' cellpadding='0'>")
         sb.Append("<tr>")
         sb.Append("		<td width='12%' valign='top' style='width: 12.88%; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>")
@@ -315,11 +309,11 @@ Partial Public Class politics
         Next
         sb.Append("</table>")
         td6.InnerHtml = sb.ToString().Trim()
-        lbl5.Text = CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 6))
+        lbl5.Text = CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 6))
     End Sub
     Private Sub getCommInfo7()
         Dim sb As New StringBuilder
-        Dim ds As DataSet = CommonInfo.getCommonInfos(studyNum, startYear, termNo, 7)
+        Dim ds As DataSet = CommonInfo.getCommonInfos(strNum, strStart, strTerm, 7)
         sb.Append("<table width='100%' border='0' cellspacing='0' cellpadding='0'>")
         sb.Append("<tr>")
         sb.Append("		<td width='12%' valign='top' style='width: 12.88%; border: 1.0pt solid black; padding-left: 5.4pt; padding-right: 5.4pt; padding-top: 0cm; padding-bottom: 0cm'>")
@@ -365,7 +359,7 @@ Partial Public Class politics
         Next
         sb.Append("</table>")
         td7.InnerHtml = sb.ToString().Trim()
-        lbl6.Text = CInt(CommonInfo.getCommonInfosSum(studyNum, startYear, termNo, 7))
+        lbl6.Text = CInt(CommonInfo.getCommonInfosSum(strNum, strStart, strTerm, 7))
         Label1.Text = CInt(lbl1.Text.Trim()) + CInt(lbl2.Text.Trim()) + CInt(lbl3.Text.Trim())
         Label1.Text += CInt(lbl4.Text.Trim()) + CInt(lbl5.Text.Trim()) + CInt(lbl6.Text.Trim()) + 75
         lbl7.Text = CInt(Label1.Text.Trim()) * 0.2

@@ -43,8 +43,8 @@ Partial Public Class signIn
             cls.id = CType(GridViewUsers.Rows(i).Cells(0).Text.Trim, Integer)
             cls.studynum = txtstudynum.Text.Trim
 
-            cls.week = CType(GridViewUsers.Rows(i).Cells(2).Text.Trim, String)
-            cls.type = CType(GridViewUsers.Rows(i).Cells(1).Text.Trim, String)
+            cls.week = GridViewUsers.Rows(i).Cells(2).Text.Trim
+            cls.type = GridViewUsers.Rows(i).Cells(1).Text.Trim
             cls.term = ddlTerm.SelectedItem.Text.Trim
             cls.termyear = txtStart.Text.Trim
             Try

@@ -21,7 +21,7 @@ Partial Public Class gradeAdd
     Protected Sub btnsave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnsave.Click
         If Not IsValid Then Return
 
-        Dim gradeText As String = "", _tempText As String = ""
+        Dim gradeText As String = ""
         Dim hasGrades As Boolean
         If StudentGrades.IsExistGrades(txtstudyNum.Text.Trim()) Then
             hasGrades = True
