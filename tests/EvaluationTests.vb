@@ -21,6 +21,7 @@ Public Class EvaluationTests
                 AddRecord("E1", stype, stype)
             Next
             AddRecord("E2", 1, 0, "<i>好</i>")
+            AddRecord("E2", 9, 0, "<i>好</i>")
             Teacher.Get("SignIn.aspx?snum=E1")
             Teacher.Post(Browser.Form(P & "txtStart", "2025"), P & "btnNext")
             Teacher.Post(Browser.Form(Regex.Match(Teacher.Html, "name=""([^""]*txtmark)""").Groups(1).Value, "2"), P & "btnOk")
@@ -133,6 +134,10 @@ Public Class EvaluationTests
         Assert.Equal("105", Report("ability.aspx", "Label4"))
         Assert.Equal("15.75", t.TextOf("Label5"))
         Assert.Equal("15.75", Ranking("E1", 6))
+        ' Record text shows as text, encoded once.
+        Open("btnDetail", "E2")
+        t.Get("ability.aspx")
+        Assert.Contains(">&lt;i&gt;好&lt;/i&gt;<", t.Html)
     End Sub
 
     <Fact>
